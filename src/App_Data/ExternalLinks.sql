@@ -1,0 +1,5 @@
+CREATE TABLE ExternalLinks (
+    LinkID INTEGER NOT NULL PRIMARY KEY,
+    Description NVARCHAR(200) NULL,
+    URL NVARCHAR(1000) NULL
+);
