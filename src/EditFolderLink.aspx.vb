@@ -43,7 +43,7 @@ Public Class passwords_externallinks_editfolderlink
     Public Sub PopulateFields()
         Dim SqlCmd As OleDb.OleDbCommand
         Dim Conn As OleDb.OleDbConnection
-        Dim SqlDR As OleDb.OleDbDataReader
+        Dim SqlDR As OleDb.OleDbDataReader = Nothing
         Dim Cnt As Integer = 0
         Dim SqlQuery As String = ""
         Dim DynamicValue As String = ""
@@ -54,30 +54,33 @@ Public Class passwords_externallinks_editfolderlink
         ' OleDb needs a Provider keyword, so it is placed before the configured connection string.
         Conn = New OleDb.OleDbConnection("Provider=SQLNCLI11;" & ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
         SqlCmd = New OleDb.OleDbCommand(SqlQuery, Conn)
-        Conn.Open()
+        Try
+            Conn.Open()
 
-        SqlQuery = "SELECT Description, URL "
-        SqlQuery += "FROM [ExternalLinks] "
-        ' OleDb binds "?" placeholders by position, not by name, so parameters must be added in
-        ' this order.
-        SqlQuery += "WHERE (LinkID = ?)"
+            SqlQuery = "SELECT Description, URL "
+            SqlQuery += "FROM [ExternalLinks] "
+            ' OleDb binds "?" placeholders by position, not by name, so parameters must be added in
+            ' this order.
+            SqlQuery += "WHERE (LinkID = ?)"
 
-        SqlCmd = New OleDb.OleDbCommand(SqlQuery, Conn)
-        ' The link ID comes from the session, so it must be set before this dialog opens.
-        SqlCmd.Parameters.AddWithValue("LinkID", Session("ExternalLinkID"))
+            SqlCmd = New OleDb.OleDbCommand(SqlQuery, Conn)
+            ' The link ID comes from the session, so it must be set before this dialog opens.
+            SqlCmd.Parameters.AddWithValue("LinkID", Session("ExternalLinkID"))
 
-        SqlDR = SqlCmd.ExecuteReader
-        ' If no row matches, both text boxes stay empty; if several match, the last row's values
-        ' remain.
-        If SqlDR.HasRows Then
-            While SqlDR.Read
-                Me.Description.Text = SqlDR("Description").ToString
-                Me.URL.Text = SqlDR("URL").ToString
-            End While
-        End If
-        SqlDR.Dispose()
-        SqlCmd.Dispose()
-        Conn.Dispose()
+            SqlDR = SqlCmd.ExecuteReader
+            ' If no row matches, both text boxes stay empty; if several match, the last row's values
+            ' remain.
+            If SqlDR.HasRows Then
+                While SqlDR.Read
+                    Me.Description.Text = SqlDR("Description").ToString
+                    Me.URL.Text = SqlDR("URL").ToString
+                End While
+            End If
+        Finally
+            If SqlDR IsNot Nothing Then SqlDR.Dispose()
+            SqlCmd.Dispose()
+            Conn.Dispose()
+        End Try
     End Sub
 
     Protected Sub SaveButton_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
