@@ -41,19 +41,13 @@ Public Class passwords_externallinks_editfolderlink
     End Sub
 
     Public Sub PopulateFields()
-        Dim SqlCmd As OleDb.OleDbCommand
+        Dim SqlCmd As OleDb.OleDbCommand = Nothing
         Dim Conn As OleDb.OleDbConnection
         Dim SqlDR As OleDb.OleDbDataReader = Nothing
-        Dim Cnt As Integer = 0
         Dim SqlQuery As String = ""
-        Dim DynamicValue As String = ""
-
-        Cnt = 0
-        SqlQuery = ""
 
         ' OleDb needs a Provider keyword, so it is placed before the configured connection string.
         Conn = New OleDb.OleDbConnection("Provider=SQLNCLI11;" & ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
-        SqlCmd = New OleDb.OleDbCommand(SqlQuery, Conn)
         Try
             Conn.Open()
 
@@ -78,7 +72,7 @@ Public Class passwords_externallinks_editfolderlink
             End If
         Finally
             If SqlDR IsNot Nothing Then SqlDR.Dispose()
-            SqlCmd.Dispose()
+            If SqlCmd IsNot Nothing Then SqlCmd.Dispose()
             Conn.Dispose()
         End Try
     End Sub
@@ -90,7 +84,7 @@ Public Class passwords_externallinks_editfolderlink
         Dim script As String = "CloseAndRebind('External Link Successfully Added.');"
         ' ScriptManager's startup script also runs after an AJAX postback, and the "CloseWindow"
         ' key stops it registering twice.
-        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", script.ToString, True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", script, True)
     End Sub
 
 End Class
