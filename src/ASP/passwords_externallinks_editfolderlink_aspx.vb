@@ -163,9 +163,8 @@ Namespace ASP
             Dim block As New Global.Telerik.Web.UI.RadCodeBlock()
             RadCodeBlock1 = block
             block.ID = "RadCodeBlock1"
-            Dim script As LiteralControl = BuildClientScript()
             Dim parser As IParserAccessor = block
-            parser.AddParsedSubObject(script)
+            parser.AddParsedSubObject(BuildClientScript())
             Return block
         End Function
 
@@ -177,9 +176,8 @@ Namespace ASP
             Dim head As New HtmlHead("head")
             Head1 = head
             head.ID = "Head1"
-            Dim link As HtmlLink = BuildStyleSheetLink()
             Dim parser As IParserAccessor = head
-            parser.AddParsedSubObject(link)
+            parser.AddParsedSubObject(BuildStyleSheetLink())
             parser.AddParsedSubObject(BuildScriptIncludes())
             parser.AddParsedSubObject(BuildTitle())
             parser.AddParsedSubObject(BuildLitHead())
@@ -281,9 +279,8 @@ Namespace ASP
             Dim block As New Global.Telerik.Web.UI.RadCodeBlock()
             RadCodeBlock3 = block
             block.ID = "RadCodeBlock3"
-            Dim intro As LiteralControl = BuildIntroText()
             Dim parser As IParserAccessor = block
-            parser.AddParsedSubObject(intro)
+            parser.AddParsedSubObject(BuildIntroText())
             Return block
         End Function
 
@@ -353,9 +350,8 @@ Namespace ASP
             FileNameDIV = div
             div.ID = "FileNameDIV"
             CType(div, IAttributeAccessor).SetAttribute("style", "height: 15px;")
-            Dim labelStart As LiteralControl = BuildDescriptionLabelStart()
             Dim parser As IParserAccessor = div
-            parser.AddParsedSubObject(labelStart)
+            parser.AddParsedSubObject(BuildDescriptionLabelStart())
             parser.AddParsedSubObject(BuildLabel1())
             parser.AddParsedSubObject(BuildDescriptionBoxStart())
             parser.AddParsedSubObject(BuildDescription())
@@ -412,9 +408,8 @@ Namespace ASP
             ' The fixed 130px height is sized for the two rows inside it. Adding a row needs a
             ' larger height or the fieldset will clip or overflow.
             CType(fieldSet, IAttributeAccessor).SetAttribute("style", "width: 530px; height: 130px;")
-            Dim fieldSetStart As LiteralControl = BuildFieldSetStart()
             Dim parser As IParserAccessor = fieldSet
-            parser.AddParsedSubObject(fieldSetStart)
+            parser.AddParsedSubObject(BuildFieldSetStart())
             parser.AddParsedSubObject(BuildFileNameDIV())
             parser.AddParsedSubObject(BuildUrlLabelStart())
             parser.AddParsedSubObject(BuildLabel7())
@@ -488,9 +483,8 @@ Namespace ASP
             panel.Width = New Unit(100.0R, UnitType.Percentage)
             panel.Height = New Unit(100.0R, UnitType.Percentage)
             panel.CssClass = "mainPanel"
-            Dim containerStart As LiteralControl = BuildInnerContainerStart()
             Dim parser As IParserAccessor = panel
-            parser.AddParsedSubObject(containerStart)
+            parser.AddParsedSubObject(BuildInnerContainerStart())
             parser.AddParsedSubObject(BuildImage2())
             parser.AddParsedSubObject(BuildTitleEnd())
             parser.AddParsedSubObject(BuildRadCodeBlock3())
@@ -553,9 +547,8 @@ Namespace ASP
             Dim form As New HtmlForm()
             form1 = form
             form.ID = "form1"
-            Dim formStart As LiteralControl = BuildFormStart()
             Dim parser As IParserAccessor = form
-            parser.AddParsedSubObject(formStart)
+            parser.AddParsedSubObject(BuildFormStart())
             parser.AddParsedSubObject(BuildRadScriptManager1())
             parser.AddParsedSubObject(BuildScriptManagerSpacer())
             parser.AddParsedSubObject(BuildRadAjaxManager1())
@@ -588,9 +581,8 @@ Namespace ASP
             ' Culture is set before the controls are created, so any culture-dependent text they
             ' produce uses it.
             InitializeCulture()
-            Dim htmlStart As LiteralControl = BuildHtmlStart()
             Dim parser As IParserAccessor = pageControl
-            parser.AddParsedSubObject(htmlStart)
+            parser.AddParsedSubObject(BuildHtmlStart())
             parser.AddParsedSubObject(BuildHead1())
             parser.AddParsedSubObject(BuildBodyStart())
             parser.AddParsedSubObject(BuildForm1())
